@@ -13,10 +13,6 @@ Partial Public Class cDRANOVIO
 
     'Dreher für die Kamera 
 
-    ''' <summary>
-    ''' Key takes a Windows virtual-key code.
-    ''' </summary>
-    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Short
 
 #End Region
 

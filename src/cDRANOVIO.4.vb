@@ -104,7 +104,7 @@ End Function
 ''' Anzahl must not exceed the number of vertices in that buffer. Zero or less leaves all vertices
 ''' as they are.
 ''' </summary>
-Public Sub DreheVertexBuffer(MODE As ROTATEMODE, Mittelpunkt As Vector3, Winkel As Integer, Anzahl As Integer, BufferNummer As Byte)
+Public Sub DreheVertexBuffer(MODE As ROTATEMODE, Mittelpunkt As Vector3, Winkel As Integer, Anzahl As Integer, Optional BufferNummer As Byte = 255)
   'https://msdn.microsoft.com/de-de/library/windows/desktop/bb205921(v=vs.85).aspx
   'http://directxmathjapan.cvs.sourceforge.net/viewvc/directxmathjapan/JP/An_Implementation_of_Matrices.htm?revision=1.5&view=markup
 
@@ -133,7 +133,7 @@ End Sub
 ''' same index. If primitiveCount is not above startCount, nothing is copied, but the buffer is
 ''' still locked and unlocked.
 ''' </summary>
-Private Sub ÜbergabeDrawPrimitive(StartVertex() As D3DVERTEX, startCount As Integer, primitiveCount As Integer, BufferNummer As Byte)
+Private Sub ÜbergabeDrawPrimitive(StartVertex() As D3DVERTEX, startCount As Integer, primitiveCount As Integer, Optional BufferNummer As Byte = 255)
   Dim Vertices() As Direct3D.CustomVertex.PositionNormalTextured = DirectCast(VertexBuffer(BufferNummer).Lock(0, LockFlags.None), Direct3D.CustomVertex.PositionNormalTextured())
   For i As Integer = startCount To primitiveCount - 1
     Vertices(i).X = StartVertex(i).X
@@ -179,7 +179,7 @@ End Sub
   ''' Horizontal quad in the plane Y, spanning X..X+Länge and Z..Z+Breite. The normal is (0, A, 0).
   ''' Vertex order and texture layout match MakeRechteck.
   ''' </summary>
-  Private Sub MakePlattformRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Länge As Single, ByVal Breite As Single, ByRef Vertex() As D3DVERTEX, ByVal Count As Long)
+  Private Sub MakePlattformRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Länge As Single, ByVal Breite As Single, ByRef Vertex() As D3DVERTEX, Optional ByVal Count As Long = 0)
     CreateD3DVertex(X, Y, Z, 0, A, 0, 0, 1, Vertex(CInt(Count + 0)))
     CreateD3DVertex(X, Y, Z + Breite, 0, A, 0, 0, 0, Vertex(CInt(Count + 1)))
     CreateD3DVertex(X + Länge, Y, Z + Breite, 0, A, 0, 1, 0, Vertex(CInt(Count + 2)))
@@ -191,7 +191,7 @@ End Sub
   ''' <summary>
   ''' Quad in the plane X, spanning Y..Y+Höhe and Z..Z+Breite, with normal (A, 0, 0).
   ''' </summary>
-  Private Sub MakeSeitenRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Breite As Single, ByVal Höhe As Single, ByRef Vertex() As D3DVERTEX, ByVal Count As Long)
+  Private Sub MakeSeitenRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Breite As Single, ByVal Höhe As Single, ByRef Vertex() As D3DVERTEX, Optional ByVal Count As Long = 0)
     CreateD3DVertex(X, Y, Z, A, 0, 0, 0, 1, Vertex(CInt(Count + 0)))
     CreateD3DVertex(X, Y + Höhe, Z, A, 0, 0, 0, 0, Vertex(CInt(Count + 1)))
     CreateD3DVertex(X, Y + Höhe, Z + Breite, A, 0, 0, 1, 0, Vertex(CInt(Count + 2)))
@@ -203,7 +203,7 @@ End Sub
   ''' <summary>
   ''' Quad in the plane Z, spanning X..X+Länge and Y..Y+Höhe, with normal (0, 0, A).
   ''' </summary>
-  Private Sub MakeBeschlagRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Länge As Single, ByVal Höhe As Single, ByRef Vertex() As D3DVERTEX, ByVal Count As Long)
+  Private Sub MakeBeschlagRechteck(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal A As AUSRICHTUNGC, ByVal Länge As Single, ByVal Höhe As Single, ByRef Vertex() As D3DVERTEX, Optional ByVal Count As Long = 0)
     CreateD3DVertex(X, Y, Z, 0, 0, A, 0, 1, Vertex(CInt(Count + 0)))
     CreateD3DVertex(X, Y + Höhe, Z, 0, 0, A, 0, 0, Vertex(CInt(Count + 1)))
     CreateD3DVertex(X + Länge, Y + Höhe, Z, 0, 0, A, 1, 0, Vertex(CInt(Count + 2)))
@@ -217,7 +217,7 @@ End Sub
   ''' X, X+Länge, Y, Y+Höhe. Each face's normal points away from the box. Each face repeats the
   ''' two-triangle pattern of MakeRechteck, so each face has the full 0..1 texture.
   ''' </summary>
-  Private Sub MakeWürfel(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal Länge As Single, ByVal Höhe As Single, ByVal Tiefe As Single, ByRef Vertex() As D3DVERTEX, ByVal Count As Long)
+  Private Sub MakeWürfel(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal Länge As Single, ByVal Höhe As Single, ByVal Tiefe As Single, ByRef Vertex() As D3DVERTEX, Optional ByVal Count As Long = 0)
     CreateD3DVertex(X, Y, Z, 0, 0, -1, 0, 1, Vertex(CInt(Count + 0)))
     CreateD3DVertex(X, Y + Höhe, Z, 0, 0, -1, 0, 0, Vertex(CInt(Count + 1)))
     CreateD3DVertex(X + Länge, Y + Höhe, Z, 0, 0, -1, 1, 0, Vertex(CInt(Count + 2)))

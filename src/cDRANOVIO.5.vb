@@ -136,7 +136,7 @@ Partial Public Class cDRANOVIO
         MakeDreieck(X + Radius + Radius, Y + Radius - Radius + H, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + H, Z + Radius, X + Radius + 2 * Radius, Y + Radius - Radius + H, Z + Radius, AUSRICHTUNGC.Plus, AUSRICHTUNGC.Plus, AUSRICHTUNG.MinusAusrichtung, AUSSCHNIT.Ohne, AUSSCHNIT.MitteEnde, AUSSCHNIT.Ohne, AUSSCHNIT.Ohne, AUSSCHNIT.MitteEnde, AUSSCHNIT.Ohne, Vertex, Count + 108 + 21)
     End Sub
     ' Polygon
-    Private Sub MakePolygon(ByVal V1 As D3DVECTOR, ByVal V2 As D3DVECTOR, ByVal V3 As D3DVECTOR, ByVal V1NX As AUSRICHTUNGC, ByVal V1NY As AUSRICHTUNGC, ByVal V1NZ As AUSRICHTUNGC, ByVal V2NX As AUSRICHTUNGC, ByVal V2NY As AUSRICHTUNGC, ByVal V2NZ As AUSRICHTUNGC, ByVal V3NX As AUSRICHTUNGC, ByVal V3NY As AUSRICHTUNGC, ByVal V3NZ As AUSRICHTUNGC, ByVal V1TU As AUSSCHNIT, ByVal V1TV As AUSSCHNIT, ByVal V2TU As AUSSCHNIT, ByVal V2TV As AUSSCHNIT, ByVal V3TU As AUSSCHNIT, ByVal V3TV As AUSSCHNIT, ByRef Vertex() As D3DVERTEX, ByVal Count As Long)
+    Private Sub MakePolygon(ByVal V1 As D3DVECTOR, ByVal V2 As D3DVECTOR, ByVal V3 As D3DVECTOR, ByVal V1NX As AUSRICHTUNGC, ByVal V1NY As AUSRICHTUNGC, ByVal V1NZ As AUSRICHTUNGC, ByVal V2NX As AUSRICHTUNGC, ByVal V2NY As AUSRICHTUNGC, ByVal V2NZ As AUSRICHTUNGC, ByVal V3NX As AUSRICHTUNGC, ByVal V3NY As AUSRICHTUNGC, ByVal V3NZ As AUSRICHTUNGC, ByVal V1TU As AUSSCHNIT, ByVal V1TV As AUSSCHNIT, ByVal V2TU As AUSSCHNIT, ByVal V2TV As AUSSCHNIT, ByVal V3TU As AUSSCHNIT, ByVal V3TV As AUSSCHNIT, ByRef Vertex() As D3DVERTEX, Optional ByVal Count As Long = 0)
         ' Vertex 1
         CreateD3DVertex(V1.X, V1.Y, V1.Z, V1NX, V1NY, V1NZ, V1TU, V1TV, Vertex(Count + 0))
         ' Vertex 2

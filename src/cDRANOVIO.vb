@@ -208,7 +208,7 @@ Partial Public Class cDRANOVIO
 
     End Sub
 
-    Public Sub RenderPolygon(ByVal NummerVertexBuffer As Byte, ByVal StartVertex As Integer, ByVal AnzahlPolygone As Integer)
+    Public Sub RenderPolygon(ByVal NummerVertexBuffer As Byte, Optional ByVal StartVertex As Integer = 0, Optional ByVal AnzahlPolygone As Integer = 0)
         On Error Resume Next
         ' The stream and vertex format are set again on every call, because another draw may have
         ' changed them. AnzahlPolygone triangles take up 3 * AnzahlPolygone vertices starting at
