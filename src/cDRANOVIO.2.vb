@@ -171,11 +171,13 @@ Partial Public Class cDRANOVIO
         MYDEVICE.Clear(ClearFlags.Target + ClearFlags.ZBuffer, System.Drawing.Color.Black, 1.0, 0)
         If TheMode = True Then MaleSky(dreher, droher)
         MYDEVICE.BeginScene()
+        TheSprite.Begin(SpriteFlags.AlphaBlend)
     End Sub
 
     Sub EndeSynchronisation(ByVal TheFrame As FRAMES)
         On Error Resume Next
 
+        TheSprite.End()
         MYDEVICE.EndScene()
         MYDEVICE.Present()
         ' DoEvents keeps the window's message queue served between frames. The FRAMES value is
@@ -224,7 +226,7 @@ Partial Public Class cDRANOVIO
         KopiereBild(0, 0, mSchirmBreite, mSchirmHöhe, 0 - V + 360, H, 360, 180, TheSurface)
     End Sub
 
-    Sub LeseSprite(ByVal DateiName As String, ByVal TheTextur As Texture, ByVal BreiteTextur As Integer, ByVal HöheTextur As Integer, ByVal Modus As Boolean)
+    Sub LeseSprite(ByVal DateiName As String, ByRef TheTextur As Texture, ByVal BreiteTextur As Integer, ByVal HöheTextur As Integer, ByVal Modus As Boolean)
         On Error Resume Next
 
         If Modus = False Then

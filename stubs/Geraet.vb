@@ -177,6 +177,7 @@ Namespace Microsoft.DirectX.Direct3D
         End Function
 
         Public Sub StretchRectangle(ByVal Quelle As Surface, ByVal QuellRechteck As Rectangle, ByVal Ziel As Surface, ByVal ZielRechteck As Rectangle, ByVal Filter As TextureFilter)
+            If Quelle Is Nothing Then Throw New ArgumentNullException("Quelle")
             Stretches.Add(New StretchCall With {.Source = QuellRechteck, .Target = ZielRechteck})
         End Sub
 
