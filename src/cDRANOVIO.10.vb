@@ -186,7 +186,6 @@ Partial Public Class cDRANOVIO
             droher = KameraBlickUpDown
             ' Restoring inside the loop means every triangle's probes start from the caller's
             ' dreher and droher, not from the last probe angle.
-            SetzeBetrachterView(dreher, droher)
             ' zum nächsten Polygon 
             Zaehler += 3
         Next
