@@ -58,7 +58,6 @@ Public Module mDRANOVIO
     ''' </summary>
     Public Enum FRAMES
         Ohne = 0
-        FPS60 = 16
         FPS30 = 33
     End Enum
 

@@ -35,7 +35,6 @@ Namespace Microsoft.DirectX.Direct3D
     End Enum
 
     Public Enum TextureFilter
-        None = 0
         Linear = 2
     End Enum
 
@@ -82,7 +81,6 @@ Namespace Microsoft.DirectX.Direct3D
 
     Public Enum Pool
         [Default] = 0
-        Managed = 1
     End Enum
 
     <Flags> Public Enum LockFlags
