@@ -10,7 +10,24 @@ Module Hilfe
     ''' A host program's start: the art beside the test dll as the working directory, a picture box
     ''' and Aktiviere.
     ''' </summary>
+    Private DisplayBereit As Boolean
+
+    ''' <summary>
+    ''' Windows Forms under Mono gives up for good when its first window finds no X display, so the
+    ''' first start waits until the display answers.
+    ''' </summary>
+    Private Sub WarteAufDisplay()
+        For Versuch As Integer = 1 To 50
+            Dim Probe As Process = Process.Start(New ProcessStartInfo("xdotool", "getmouselocation") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Probe.WaitForExit()
+            If Probe.ExitCode = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        DisplayBereit = True
+    End Sub
+
     Function StarteEngine(Optional ByVal Breite As Integer = 640, Optional ByVal Höhe As Integer = 480) As cDRANOVIO
+        If Not DisplayBereit Then WarteAufDisplay()
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         Dim Engine As New cDRANOVIO
         Engine.Aktiviere(New PictureBox With {.Width = Breite, .Height = Höhe})
