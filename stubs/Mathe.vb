@@ -61,13 +61,13 @@ Namespace Microsoft.DirectX
         End Function
 
         Public Shared Function Multiply(ByVal A As Matrix, ByVal B As Matrix) As Matrix
-            Dim Z(3)() As Single
+            Dim Z(3)() As Single, Rechts()() As Single = {B.Zeile(0), B.Zeile(1), B.Zeile(2), B.Zeile(3)}
             For I As Integer = 0 To 3
                 Z(I) = New Single(3) {}
                 Dim Links() As Single = A.Zeile(I)
                 For J As Integer = 0 To 3
                     For K As Integer = 0 To 3
-                        Z(I)(J) += Links(K) * B.Zeile(K)(J)
+                        Z(I)(J) += Links(K) * Rechts(K)(J)
                     Next
                 Next
             Next

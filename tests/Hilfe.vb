@@ -18,13 +18,18 @@ Module Hilfe
     ''' </summary>
     Private Sub WarteAufDisplay()
         For Versuch As Integer = 1 To 50
-            Dim Probe As Process = Process.Start(New ProcessStartInfo("xdotool", "getmouselocation") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-            Probe.WaitForExit()
-            If Probe.ExitCode = 0 Then Exit For
+            If Xdotool("getmouselocation") = 0 Then Exit For
             Threading.Thread.Sleep(100)
         Next
         DisplayBereit = True
     End Sub
+
+    ''' <summary>Runs xdotool on the test's X display and gives its exit code.</summary>
+    Function Xdotool(ByVal Befehl As String) As Integer
+        Dim Aufruf As Process = Process.Start(New ProcessStartInfo("xdotool", Befehl) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Aufruf.WaitForExit()
+        Return Aufruf.ExitCode
+    End Function
 
     Function StarteEngine(Optional ByVal Breite As Integer = 640, Optional ByVal Höhe As Integer = 480) As cDRANOVIO
         If Not DisplayBereit Then WarteAufDisplay()

@@ -32,10 +32,6 @@ Public Class KameraTests
         Engine.DeAktiviere()
     End Sub
 
-    Private Shared Sub Xdotool(ByVal Befehl As String)
-        Process.Start(New ProcessStartInfo("xdotool", Befehl) With {.UseShellExecute = False}).WaitForExit()
-    End Sub
-
     ''' <summary>SchaueCam with Taste held down on the test's X display, which the engine's window keeps open.</summary>
     Private Shared Sub MitTaste(ByVal Engine As cDRANOVIO, ByVal Taste As String, ByVal SpeedR As Short)
         Xdotool("keydown " & Taste)
