@@ -56,6 +56,14 @@ Public Class KameraTests
         Engine.camRotatedX = 0
         MitTaste(Engine, "Up", 5)
         Assert.Equal(0.5F, Engine.camWeltPositionX, 4)
+        ' Taste answers any ordinary key, not only the camera's.
+        Assert.False(Engine.Taste(27))
+        Xdotool("keydown Escape")
+        Try
+            Assert.True(Engine.Taste(27))
+        Finally
+            Xdotool("keyup Escape")
+        End Try
         Engine.DeAktiviere()
     End Sub
 
