@@ -32,14 +32,18 @@ Public Class KameraTests
         Engine.DeAktiviere()
     End Sub
 
-    ''' <summary>SchaueCam with Taste held down on the test's X display, which the engine's window keeps open.</summary>
-    Private Shared Sub MitTaste(ByVal Engine As cDRANOVIO, ByVal Taste As String, ByVal SpeedR As Short)
+    ''' <summary>Runs Aktion with Taste held down on the test's X display, which the engine's window keeps open.</summary>
+    Private Shared Sub Gehalten(ByVal Taste As String, ByVal Aktion As Action)
         Xdotool("keydown " & Taste)
         Try
-            Engine.SchaueCam(0.5, SpeedR)
+            Aktion()
         Finally
             Xdotool("keyup " & Taste)
         End Try
+    End Sub
+
+    Private Shared Sub MitTaste(ByVal Engine As cDRANOVIO, ByVal Taste As String, ByVal SpeedR As Short)
+        Gehalten(Taste, Sub() Engine.SchaueCam(0.5, SpeedR))
     End Sub
 
     <Fact>
@@ -58,12 +62,7 @@ Public Class KameraTests
         Assert.Equal(0.5F, Engine.camWeltPositionX, 4)
         ' Taste answers any ordinary key, not only the camera's.
         Assert.False(Engine.Taste(27))
-        Xdotool("keydown Escape")
-        Try
-            Assert.True(Engine.Taste(27))
-        Finally
-            Xdotool("keyup Escape")
-        End Try
+        Gehalten("Escape", Sub() Assert.True(Engine.Taste(27)))
         Engine.DeAktiviere()
     End Sub
 
