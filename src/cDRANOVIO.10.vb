@@ -376,7 +376,7 @@ Partial Public Class cDRANOVIO
 
                     MYDEVICE.TextureState(1).ColorOperation = TextureOperation.Modulate
                     MYDEVICE.TextureState(1).ColorArgument1 = TextureArgument.TextureColor
-                    MYDEVICE.TextureState(1).ColorArgument2 = TextureArgument.TextureColor
+                    MYDEVICE.TextureState(1).ColorArgument2 = TextureArgument.Current
 
                 Case 2
 
@@ -385,7 +385,7 @@ Partial Public Class cDRANOVIO
                     MYDEVICE.TextureState(1).ColorOperation = TextureOperation.Lerp
                     MYDEVICE.TextureState(1).ColorArgument0 = TextureArgument.Diffuse
                     MYDEVICE.TextureState(1).ColorArgument1 = TextureArgument.TextureColor
-                    MYDEVICE.TextureState(1).ColorArgument2 = TextureArgument.TextureColor
+                    MYDEVICE.TextureState(1).ColorArgument2 = TextureArgument.Current
 
             End Select
 

@@ -112,6 +112,7 @@ Namespace Microsoft.DirectX.Direct3D
 
     Public Enum TextureArgument
         Diffuse = 0
+        Current = 1
         TextureColor = 2
     End Enum
 

@@ -46,11 +46,16 @@ Public Class MultiMeshTests
         Assert.Equal(TextureOperation.Lerp, Stufe.ColorOperation)
         Assert.Equal(1, Stufe.TextureCoordinateIndex)
         Assert.Equal(TextureArgument.Diffuse, Stufe.ColorArgument0)
+        ' Texture B (stage 1) is mixed with stage 0's result, texture A, in both Wert 1 and 2.
+        Assert.Equal({TextureArgument.TextureColor, TextureArgument.Current}, {Stufe.ColorArgument1, Stufe.ColorArgument2})
         ' Values other than 0, 1 and 2 leave the operation as it was.
         Engine.SetzeMultiTextur(0, 0, 7, False)
         Assert.Equal(TextureOperation.Lerp, Stufe.ColorOperation)
         Engine.SetzeMultiTextur(0, 0, 0, False)
         Assert.Equal(TextureOperation.Disable, Stufe.ColorOperation)
+        Engine.SetzeMultiTextur(0, 0, 1, False)
+        Assert.Equal(TextureOperation.Modulate, Stufe.ColorOperation)
+        Assert.Equal({TextureArgument.TextureColor, TextureArgument.Current}, {Stufe.ColorArgument1, Stufe.ColorArgument2})
         Engine.SetzeMultiTextur(0, 0, 64, True)
         Assert.Equal(TextureOperation.BlendFactorAlpha, Stufe.ColorOperation)
         Assert.Equal(&H40000000, Geraet().RenderState.TextureFactor)
