@@ -38,10 +38,9 @@ Partial Public Class cDRANOVIO
 
     Public Sub Aktiviere(ByVal JourPicture As System.Windows.Forms.PictureBox)
 
-        ' Errors are ignored here. If creating the device fails, MYDEVICE stays Nothing and every
-        ' later line in this sub fails without notice. If default.bmp is missing, slot 0 stays
-        ' empty.
-        On Error Resume Next
+        ' A device that can't be made, or a missing default.bmp, throws to the caller. A missing
+        ' font16.bmp or sky.bmp leaves the text or the sky out, as LeseZeichensatz and LeseSkyBild
+        ' pass over their errors.
 
         MyPresentParameters = New PresentParameters
         MyPresentParameters.Windowed = True

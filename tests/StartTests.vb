@@ -15,6 +15,10 @@ Public Class StartTests
         Engine.DeAktiviere()
         Assert.True(G.Disposed)
         Assert.True(Standard.Disposed)
+
+        ' Without default.bmp in the working directory the start fails where the caller sees it.
+        Environment.CurrentDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Assert.ThrowsAny(Of Exception)(Sub() Engine.Aktiviere(New PictureBox With {.Width = 320, .Height = 240}))
     End Sub
 
     <Fact>
