@@ -208,10 +208,12 @@ Partial Public Class cDRANOVIO
         Dim Ziel As New System.Drawing.Rectangle
         Dim Quelle As New System.Drawing.Rectangle
         Ziel.X = ZuX : Ziel.Y = ZuY
-        Ziel.Width = ZuX + ZuBreite : Ziel.Height = ZuY + ZuHöhe
+        Ziel.Width = ZuBreite : Ziel.Height = ZuHöhe
         Quelle.X = VonX : Quelle.Y = VonY
-        Quelle.Width = VonX + VonBreite : Quelle.Height = VonY + VonHöhe
-        MYDEVICE.StretchRectangle(TheSurface, Quelle, MYDEVICE.GetBackBuffer(0, 0, BackBufferType.Mono), Ziel, TextureFilter.Linear)
+        Quelle.Width = VonBreite : Quelle.Height = VonHöhe
+        Dim Bildpuffer As Surface = MYDEVICE.GetBackBuffer(0, 0, BackBufferType.Mono)
+        MYDEVICE.StretchRectangle(TheSurface, Quelle, Bildpuffer, Ziel, TextureFilter.Linear)
+        Bildpuffer.Dispose()
         Ziel = Nothing : Quelle = Nothing
     End Sub
 
@@ -258,7 +260,7 @@ Partial Public Class cDRANOVIO
         vRC.X = Breite / 2 : vRC.Y = Höhe / 2
         Rechteck = New Rectangle
         Rechteck.X = VonX : Rechteck.Y = VonY
-        Rechteck.Width = VonX + Breite : Rechteck.Height = VonY + Höhe
+        Rechteck.Width = Breite : Rechteck.Height = Höhe
         ' The image turns around its own centre, half of Breite and Höhe, by Rotate degrees.
         ' Colour -1 is opaque white, so it is drawn without a tint. Sprite.Draw must run between
         ' the sprite's Begin and End.

@@ -23,7 +23,7 @@ Public Class BildTests
         Engine.camRotatedY = 30
         Engine.StartSynchronisation(True)
         Dim Himmel As StretchCall = Geraet().Stretches(0)
-        Assert.Equal({270, 30}, {Himmel.Source.X, Himmel.Source.Y})
+        Assert.Equal(New Rectangle(270, 30, 360, 180), Himmel.Source)
         Assert.Equal(New Rectangle(0, 0, 640, 480), Himmel.Target)
 
         Engine.LöscheSkyBild()
@@ -55,7 +55,7 @@ Public Class BildTests
         Engine.EndeSynchronisation(FRAMES.Ohne)
         Dim Zug As SpriteCall = Geraet().SpriteDraws.Single()
         Assert.Same(Bild, Zug.Texture)
-        Assert.Equal({16, 0}, {Zug.Source.X, Zug.Source.Y})
+        Assert.Equal(New Rectangle(16, 0, 16, 16), Zug.Source)
         Assert.Equal({10.0F, 20, 8, 8}, {Zug.Position.X, Zug.Position.Y, Zug.Center.X, Zug.Center.Y})
         Assert.Equal(1.5708F, Zug.Rotation, 3)
 
