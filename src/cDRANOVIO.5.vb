@@ -40,7 +40,7 @@ Partial Public Class cDRANOVIO
         ' vorne rechts 
         MakeRechteck(X + Radius + Radius, Y + Radius - Radius + Radius, Z + Radius + 2 * Radius, X + Radius + Radius, Y + Radius - Radius + 2 * Radius, Z + Radius + 2 * Radius, X + Radius + 2 * Radius, Y + Radius - Radius + 2 * Radius, Z + Radius + Radius, X + Radius + 2 * Radius, Y + Radius - Radius + Radius, Z + Radius + Radius, AUSRICHTUNGC.Plus, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Plus, Vertex, Count + 72)
         ' hinten oben
-        MakeRechteck(X + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, X + Radius, Y + Radius - Radius + 2 * Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + 2 * Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Plus, Vertex, Count + 78)
+        MakeRechteck(X + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, X + Radius, Y + Radius - Radius + 2 * Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + 2 * Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Minus, Vertex, Count + 78)
         ' hinten unten
         MakeRechteck(X + Radius, Y + Radius - Radius, Z + Radius, X + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius, Z + Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Minus, AUSRICHTUNGC.Minus, Vertex, Count + 84)
         ' hinten
@@ -107,7 +107,7 @@ Partial Public Class cDRANOVIO
         ' vorne rechts 
         MakeRechteck(X + Radius + Radius, Y + Radius - Radius, Z + Radius + 2 * Radius, X + Radius + Radius, Y + Radius - Radius + H, Z + Radius + 2 * Radius, X + Radius + 2 * Radius, Y + Radius - Radius + H, Z + Radius + Radius, X + Radius + 2 * Radius, Y + Radius - Radius, Z + Radius + Radius, AUSRICHTUNGC.Plus, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Plus, Vertex, Count + 72)
         ' hinten oben
-        MakeRechteck(X + Radius, Y + Radius - Radius, Z + Radius - Radius, X + Radius, Y + Radius - Radius + H, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + H, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius, Z + Radius - Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Plus, Vertex, Count + 78)
+        MakeRechteck(X + Radius, Y + Radius - Radius, Z + Radius - Radius, X + Radius, Y + Radius - Radius + H, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius + H, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius, Z + Radius - Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Minus, Vertex, Count + 78)
         ' hinten unten
         MakeRechteck(X + Radius, Y + Radius - Radius, Z + Radius, X + Radius, Y + Radius - Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius, Z + Radius - Radius, X + Radius + Radius, Y + Radius - Radius, Z + Radius, AUSRICHTUNGC.Keine, AUSRICHTUNGC.Minus, AUSRICHTUNGC.Minus, Vertex, Count + 84)
         ' hinten
