@@ -246,8 +246,9 @@ Partial Public Class cDRANOVIO
     'Erzeuge MultiVertexBuffer
     Public Sub ErstelleMultiVertexBuffer(ByVal Nummer As Byte, ByVal AnzahlVertexe As Integer)
 
-        ' Usage and pool are both 0. A buffer already in this slot is replaced without
-        ' Dispose, so free it with FreigabeMultiVertexBuffer first.
+        ' Usage and pool are both 0. A buffer already in this slot is disposed before it is
+        ' replaced.
+        If Not VertexBufferMulti(Nummer) Is Nothing Then VertexBufferMulti(Nummer).Dispose()
         VertexBufferMulti(Nummer) = _
             New VertexBuffer(GetType(D3DVERTEXMULTI), AnzahlVertexe, MYDEVICE, _
             0, mVertex, 0)

@@ -283,6 +283,7 @@ Partial Public Class cDRANOVIO
     Sub LöscheZeichensatz()
         On Error Resume Next
 
+        FontBuffer.Dispose()
         FontBuffer = Nothing
     End Sub
 
@@ -359,8 +360,7 @@ Partial Public Class cDRANOVIO
             Case "." : Hohl.X = XFontHohl(36) : Hohl.Y = YFontHohl(36) : Hohl.Width = FontBreite : Hohl.Height = FontHöhe : KopiereSprite(FontBuffer, X, Y, Hohl.X, Hohl.Y, Hohl.Width, Hohl.Height, 0)
             Case " " : Hohl.X = XFontHohl(37) : Hohl.Y = YFontHohl(37) : Hohl.Width = FontBreite : Hohl.Height = FontHöhe : KopiereSprite(FontBuffer, X, Y, Hohl.X, Hohl.Y, Hohl.Width, Hohl.Height, 0)
             Case "|" : Hohl.X = XFontHohl(38) : Hohl.Y = YFontHohl(38) : Hohl.Width = FontBreite : Hohl.Height = FontHöhe : KopiereSprite(FontBuffer, X, Y, Hohl.X, Hohl.Y, Hohl.Width, Hohl.Height, 0)
-            ' '-' draws cell 12, the same cell as 'm'.
-            Case "-" : Hohl.X = XFontHohl(12) : Hohl.Y = YFontHohl(12) : Hohl.Width = FontBreite : Hohl.Height = FontHöhe : KopiereSprite(FontBuffer, X, Y, Hohl.X, Hohl.Y, Hohl.Width, Hohl.Height, 0)
+            Case "-" : Hohl.X = XFontHohl(39) : Hohl.Y = YFontHohl(39) : Hohl.Width = FontBreite : Hohl.Height = FontHöhe : KopiereSprite(FontBuffer, X, Y, Hohl.X, Hohl.Y, Hohl.Width, Hohl.Height, 0)
         End Select
     End Sub
 

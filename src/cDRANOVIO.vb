@@ -234,7 +234,8 @@ Partial Public Class cDRANOVIO
 
     Public Sub ErstelleVertexBuffer(ByVal Nummer As Byte, ByVal Anzahl As Integer)
         ' Slots are indexed by Byte, so there are at most 256 of them (0 to 255). An existing
-        ' buffer in the slot is overwritten without being disposed.
+        ' buffer in the slot is disposed before the new one takes its place.
+        If Not VertexBuffer(Nummer) Is Nothing Then VertexBuffer(Nummer).Dispose()
         VertexBuffer(Nummer) = New Microsoft.DirectX.Direct3D.VertexBuffer(GetType(CustomVertex.PositionNormalTextured), Anzahl, MYDEVICE, Usage.None, CustomVertex.PositionNormalTextured.Format, Pool.Default)
     End Sub
 

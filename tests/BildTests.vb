@@ -81,7 +81,7 @@ Public Class BildTests
         Assert.Equal("0,0@0,0 16,0@32,0", Zellen(Engine, Sub() Engine.TextAusgabe(0, 0, "A#b", False)))
         ' Centred: 640 / 2 - 5 * 16 / 2 = 280, whatever X says.
         Assert.Equal("280", Zellen(Engine, Sub() Engine.TextAusgabe(7, 0, "hallo", True)).Split(" "c)(0).Split("@"c)(1).Split(","c)(0))
-        Assert.Equal("192,0@5,6", Zellen(Engine, Sub() Engine.ZeichenAusgabe(5, 6, "-"c)))
+        Assert.Equal("304,16@5,6", Zellen(Engine, Sub() Engine.ZeichenAusgabe(5, 6, "-"c)))
         Engine.DeAktiviere()
     End Sub
 
