@@ -6,10 +6,6 @@ Imports Microsoft.DirectX.Direct3D
 
 Module Hilfe
 
-    ''' <summary>
-    ''' A host program's start: the art beside the test dll as the working directory, a picture box
-    ''' and Aktiviere.
-    ''' </summary>
     Private DisplayBereit As Boolean
 
     ''' <summary>
@@ -31,6 +27,10 @@ Module Hilfe
         Return Aufruf.ExitCode
     End Function
 
+    ''' <summary>
+    ''' A host program's start: the art beside the test dll as the working directory, a picture box
+    ''' and Aktiviere.
+    ''' </summary>
     Function StarteEngine(Optional ByVal Breite As Integer = 640, Optional ByVal Höhe As Integer = 480) As cDRANOVIO
         If Not DisplayBereit Then WarteAufDisplay()
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
