@@ -169,7 +169,7 @@ Partial Public Class cDRANOVIO
         On Error Resume Next
 
         MYDEVICE.Clear(ClearFlags.Target + ClearFlags.ZBuffer, System.Drawing.Color.Black, 1.0, 0)
-        If TheMode = True Then MaleSky(dreher, droher)
+        If TheMode = True Then MaleSky(Gierung, Neigung)
         MYDEVICE.BeginScene()
         TheSprite.Begin(SpriteFlags.AlphaBlend)
     End Sub

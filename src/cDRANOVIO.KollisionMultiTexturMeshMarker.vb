@@ -41,8 +41,8 @@ Partial Public Class cDRANOVIO
         Dim ViewPositionXBackup As Single = ViewPositionX
         Dim ViewPositionYBackup As Single = ViewPositionY
         Dim ViewPositionZBackup As Single = ViewPositionZ
-        Dim KameraBlickLeftRight As Integer = dreher
-        Dim KameraBlickUpDown As Integer = droher
+        Dim KameraBlickLeftRight As Integer = Gierung
+        Dim KameraBlickUpDown As Integer = Neigung
         ' Buffer sperren (haben ja genug Zeit) und Vertex-Array anfordern 
 
         Dim meshVertexes As CustomVertex.PositionNormalTextured() = DirectCast(VertexBuffer(NummerVertexBuffer).Lock(0, LockFlags.ReadOnly), CustomVertex.PositionNormalTextured())
@@ -77,7 +77,7 @@ Partial Public Class cDRANOVIO
             ' keep the current vertical angle with horizontal angles 0, 90, 180 and 270. Each
             ' ray direction is read back from ViewPositionX/Y/Z right after
             ' SetzeBetrachterView.
-            SetzeBetrachterView(dreher, 0)
+            SetzeBetrachterView(Gierung, 0)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -92,7 +92,7 @@ Partial Public Class cDRANOVIO
                 End If
             End If
 
-            SetzeBetrachterView(dreher, 180)
+            SetzeBetrachterView(Gierung, 180)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -106,7 +106,7 @@ Partial Public Class cDRANOVIO
                     End If
                 End If
             End If
-            SetzeBetrachterView(dreher, 90)
+            SetzeBetrachterView(Gierung, 90)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -121,7 +121,7 @@ Partial Public Class cDRANOVIO
                 End If
             End If
 
-            SetzeBetrachterView(0, droher)
+            SetzeBetrachterView(0, Neigung)
 
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
@@ -136,7 +136,7 @@ Partial Public Class cDRANOVIO
                     End If
                 End If
             End If
-            SetzeBetrachterView(90, droher)
+            SetzeBetrachterView(90, Neigung)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -150,7 +150,7 @@ Partial Public Class cDRANOVIO
                     End If
                 End If
             End If
-            SetzeBetrachterView(180, droher)
+            SetzeBetrachterView(180, Neigung)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -164,7 +164,7 @@ Partial Public Class cDRANOVIO
                     End If
                 End If
             End If
-            SetzeBetrachterView(270, droher)
+            SetzeBetrachterView(270, Neigung)
             ' If wirklich eine Kollision aufgetreten ist. 
             Check = Geometry.IntersectTri(Temp1.GetPosition(), Temp2.GetPosition(), Temp3.GetPosition(), ThePosition, New Vector3(ViewPositionX, ViewPositionY, ViewPositionZ), TempInfo(I))
             If (Check = True) Then
@@ -182,10 +182,10 @@ Partial Public Class cDRANOVIO
             ViewPositionX = ViewPositionXBackup
             ViewPositionY = ViewPositionYBackup
             ViewPositionZ = ViewPositionZBackup
-            dreher = KameraBlickLeftRight
-            droher = KameraBlickUpDown
+            Gierung = KameraBlickLeftRight
+            Neigung = KameraBlickUpDown
             ' Restoring inside the loop means every triangle's probes start from the caller's
-            ' dreher and droher, not from the last probe angle.
+            ' Gierung and Neigung, not from the last probe angle.
             ' zum nächsten Polygon 
             Zaehler += 3
         Next
@@ -742,19 +742,19 @@ Partial Public Class cDRANOVIO
     ''' </summary>
     Public Property camRotatedX() As Short
         Get
-            camRotatedX = dreher
+            camRotatedX = Gierung
         End Get
         Set(ByVal Value As Short)
-            dreher = Value
+            Gierung = Value
         End Set
     End Property
 
     Public Property camRotatedY() As Short
         Get
-            camRotatedY = droher
+            camRotatedY = Neigung
         End Get
         Set(ByVal Value As Short)
-            droher = Value
+            Neigung = Value
         End Set
     End Property
 

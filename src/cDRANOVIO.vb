@@ -18,7 +18,7 @@ Partial Public Class cDRANOVIO
     Private PMAT As Microsoft.DirectX.Matrix
     Private DMAT As Microsoft.DirectX.Matrix
 
-    Private dreher, droher As Short
+    Private Gierung, Neigung As Short
     Private WeltPositionX, WeltPositionY, WeltPositionZ, BackupWeltPositionX, BackupWeltPositionY, BackupWeltPositionZ, ViewPositionX, ViewPositionY, ViewPositionZ As Single
 
     Private mSchirmBreite, mSchirmHöhe As Integer
@@ -521,34 +521,34 @@ Partial Public Class cDRANOVIO
 
         ' Man schaut nach links oder rechts 
         If Taste(100) Or Taste(37) Then
-            dreher = CType(dreher + SpeedR, Short)
+            Gierung = CType(Gierung + SpeedR, Short)
             ' Yaw wraps within one turn. With SpeedR 5, turning left from 355 gives 360, which is
-            ' above 355, so dreher becomes 5. Turning right from 5 gives 0, which is below 5, so
-            ' dreher becomes 360.
-            If dreher > 360 - SpeedR Then dreher = SpeedR
+            ' above 355, so Gierung becomes 5. Turning right from 5 gives 0, which is below 5, so
+            ' Gierung becomes 360.
+            If Gierung > 360 - SpeedR Then Gierung = SpeedR
         End If
         '
         If Taste(102) Or Taste(39) Then
-            dreher -= SpeedR
-            If dreher < SpeedR Then dreher = 360
+            Gierung -= SpeedR
+            If Gierung < SpeedR Then Gierung = 360
         End If
         '
         ' Man schaut nach oben oder unten 
         If Taste(103) Or Taste(33) Then
-            ' Pitch stays between 0 and 180 only while droher is a multiple of SpeedR, because the
+            ' Pitch stays between 0 and 180 only while Neigung is a multiple of SpeedR, because the
             ' check is made before the step.
-            If droher > 0 Then droher -= SpeedR
+            If Neigung > 0 Then Neigung -= SpeedR
         End If
         '
         If Taste(97) Or Taste(34) Then
-            If droher < 180 Then droher += SpeedR
+            If Neigung < 180 Then Neigung += SpeedR
         End If
 
         ' Key 101 (numpad 5) or 67 (C) sets the pitch back to 90, the middle of the 0 to 180
         ' range.
-        If Taste(101) Or Taste(67) Then droher = 90
+        If Taste(101) Or Taste(67) Then Neigung = 90
 
-        SetzeViewCam(dreher, droher)
+        SetzeViewCam(Gierung, Neigung)
 
         ' 
         ' Man bewegt sich nach oben oder unten 
@@ -560,9 +560,9 @@ Partial Public Class cDRANOVIO
         '
         ' Man geht nach vorne oder hinten 
         '
-        If Taste(104) Or Taste(38) Then SpielerVorwärts(dreher, SpeedM)
+        If Taste(104) Or Taste(38) Then SpielerVorwärts(Gierung, SpeedM)
         ' The codes 104 and 38 are numpad 8 and Up, 98 and 40 are numpad 2 and Down.
-        If Taste(98) Or Taste(40) Then SpielerRückwärts(dreher, SpeedM)
+        If Taste(98) Or Taste(40) Then SpielerRückwärts(Gierung, SpeedM)
 
     End Sub
 
