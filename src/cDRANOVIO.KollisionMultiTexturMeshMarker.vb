@@ -509,14 +509,14 @@ Partial Public Class cDRANOVIO
     End Sub
 
     Public Sub RenderMeshSimple(ByVal MeshNummer As Byte, ByVal Position As Vector3, ByVal Scale As Short, ByVal RotateX As Single, ByVal RotateY As Single, ByVal RotateZ As Single)
-        Dim Position3 As New Vector3
+        Dim Skalierung As New Vector3
         ' Scale is a percentage applied equally to all axes: 100 gives 1.0 and 50 gives 0.5.
-        Position3.X = Scale * 0.01
-        Position3.Y = Scale * 0.01
-        Position3.Z = Scale * 0.01
+        Skalierung.X = Scale * 0.01
+        Skalierung.Y = Scale * 0.01
+        Skalierung.Z = Scale * 0.01
         ' CInt rounds the angles to whole numbers, so 12.6 becomes 13.
-        SimpleMeshBuffer(MeshNummer).MaleMesh(Position, Position3, CInt(RotateX), CInt(RotateY), CInt(RotateZ), MYDEVICE)
-        Position3 = Nothing
+        SimpleMeshBuffer(MeshNummer).MaleMesh(Position, Skalierung, CInt(RotateX), CInt(RotateY), CInt(RotateZ), MYDEVICE)
+        Skalierung = Nothing
     End Sub
 
 #End Region
