@@ -379,11 +379,6 @@ Partial Public Class cDRANOVIO
 
     Public Sub ErstelleDurationLicht(ByVal Nummer As Byte, ByVal XR As Single, ByVal YR As Single, ByVal ZR As Single, ByVal Farbe As Color)
 
-        Dim RelX As Double = 100 * Math.Cos(Geometry.DegreeToRadian(XR))
-        Dim RelY As Double = 100 * Math.Sin(Geometry.DegreeToRadian(XR))
-        Dim RelZ As Double = RelX * -1
-        Dim RelYR As Single = YR
-        Dim RelZR As Double = RelY
         LightBuffer(Nummer) = New Light
         LightBuffer(Nummer).Type = LightType.Directional
         LightBuffer(Nummer).Ambient = Farbe
@@ -417,11 +412,8 @@ Partial Public Class cDRANOVIO
 
     Public Sub ErstelleSpotLicht(ByVal Nummer As Byte, ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal XR As Short, ByVal YR As Single, ByVal KA As Integer, ByVal KI As Integer, ByVal Farbe As Color, ByVal Weite As Single)
 
-        Dim RelX As Double = 100 * Math.Cos(Geometry.DegreeToRadian(CType(XR, Single)))
-        Dim RelY As Double = 100 * Math.Sin(Geometry.DegreeToRadian(CType(XR, Single)))
-        Dim RelZ As Double = RelX * -1
-        Dim RelYR As Single = YR
-        Dim RelZR As Double = RelY
+        Dim RelX As Double = 100 * Math.Cos(Geometry.DegreeToRadian(XR))
+        Dim RelY As Double = 100 * Math.Sin(Geometry.DegreeToRadian(XR))
         LightBuffer(Nummer) = New Light
         LightBuffer(Nummer).Type = LightType.Spot
         LightBuffer(Nummer).Ambient = Farbe
@@ -437,9 +429,9 @@ Partial Public Class cDRANOVIO
         ' The spot direction comes from the angle XR in degrees: X = -100*cos(XR) and Z =
         ' 100*sin(XR), with YR used as it is. For example, XR 0 points along (-100, YR, 0) and XR
         ' 90 along (0, YR, 100).
-        LightBuffer(Nummer).XDirection = CType(RelZ, Single)
-        LightBuffer(Nummer).YDirection = RelYR
-        LightBuffer(Nummer).ZDirection = CType(RelZR, Single)
+        LightBuffer(Nummer).XDirection = CType(-RelX, Single)
+        LightBuffer(Nummer).YDirection = YR
+        LightBuffer(Nummer).ZDirection = CType(RelY, Single)
         ' Degrees are turned into radians with 57.296 degrees per radian, so KA 45 gives about
         ' 0.785.
         LightBuffer(Nummer).OuterConeAngle = CType(KA / 57.296, Single)
@@ -521,7 +513,7 @@ Partial Public Class cDRANOVIO
 
         ' Man schaut nach links oder rechts 
         If Taste(100) Or Taste(37) Then
-            Gierung = CType(Gierung + SpeedR, Short)
+            Gierung += SpeedR
             ' Yaw wraps within one turn. With SpeedR 5, turning left from 355 gives 360, which is
             ' above 355, so Gierung becomes 5. Turning right from 5 gives 0, which is below 5, so
             ' Gierung becomes 360.
