@@ -489,8 +489,7 @@ Partial Public Class cDRANOVIO
     End Sub
 
     Function SetTexturFromAnimation(ByVal AnimationNummer As Byte) As Integer
-        Dim Returner As Integer = TexturAnimationBuffer(AnimationNummer)
-        Return Returner
+        Return TexturAnimationBuffer(AnimationNummer)
     End Function
 
     ''' <summary>

@@ -269,11 +269,9 @@ Partial Public Class cDRANOVIO
         ' The whole buffer is locked to write a single vertex, and Nummer must be below the
         ' vertex count used at creation. ÜbergabeDrawPrimitiveMulti fills many vertices with
         ' one lock.
-        Dim TempVertexBufferMulti As VertexBuffer = VertexBufferMulti(BufferNummer)
-
         ' Buffer sperren und Vertex-Array anfordern
         Dim verts As D3DVERTEXMULTI() = _
-            DirectCast(TempVertexBufferMulti.Lock(0, LockFlags.None), _
+            DirectCast(VertexBufferMulti(BufferNummer).Lock(0, LockFlags.None), _
                               D3DVERTEXMULTI())
 
         'Übergabe der Parameter in das Arrayfeld
@@ -291,13 +289,9 @@ Partial Public Class cDRANOVIO
         verts(Nummer).Tv1 = TV2
 
         ' Vertex-Buffer entsperren 
-        TempVertexBufferMulti.Unlock()
-
-        VertexBufferMulti(BufferNummer) = TempVertexBufferMulti
+        VertexBufferMulti(BufferNummer).Unlock()
 
         verts = Nothing
-
-        TempVertexBufferMulti = Nothing
 
     End Sub
 
@@ -305,10 +299,9 @@ Partial Public Class cDRANOVIO
     Public Sub ÜbergabeDrawPrimitiveMulti(ByVal StartVertex() As D3DVERTEXMULTI, ByVal startCount As Integer, ByVal primitiveCount As Integer, ByVal BufferNummer As Byte)
         Dim I As Integer
 
-        Dim TempVertexBuffer As VertexBuffer = VertexBufferMulti(BufferNummer)
         ' Buffer sperren und Vertex-Array anfordern 
         Dim verts As D3DVERTEXMULTI() = _
-            DirectCast(TempVertexBuffer.Lock(0, LockFlags.None), _
+            DirectCast(VertexBufferMulti(BufferNummer).Lock(0, LockFlags.None), _
                               D3DVERTEXMULTI())
         ' The same index is used on both sides, and primitiveCount acts as an exclusive end
         ' index, not a count. For example, startCount 2 and primitiveCount 6 copy vertices 2
@@ -326,13 +319,9 @@ Partial Public Class cDRANOVIO
             verts(I).Tv1 = StartVertex(I).Tv1
         Next
         ' Vertex-Buffer entsperren 
-        TempVertexBuffer.Unlock()
-
-        VertexBufferMulti(BufferNummer) = TempVertexBuffer
+        VertexBufferMulti(BufferNummer).Unlock()
 
         verts = Nothing
-
-        TempVertexBuffer = Nothing
 
     End Sub
 

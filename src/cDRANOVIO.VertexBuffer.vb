@@ -113,16 +113,13 @@ Public Sub DreheVertexBuffer(MODE As ROTATEMODE, Mittelpunkt As Vector3, Winkel 
   For i As Integer = 0 To Anzahl - 1
     ' Each vertex is rotated on its own about the same centre, so all of them keep their distances
     ' to Mittelpunkt.
-    Dim Dst As Direct3D.CustomVertex.PositionNormalTextured = DreheVertex(MODE, Mittelpunkt, Winkel, SrcVertices(i))
-    SrcVertices(i) = Dst
+    SrcVertices(i) = DreheVertex(MODE, Mittelpunkt, Winkel, SrcVertices(i))
   Next
 
   ' The buffer stays locked through the whole loop, and Unlock follows it on the normal path only.
   VertexBuffer(BufferNummer).Unlock()
 
   SrcVertices = Nothing 'auch wenn kein Destroy anzusehen...
-
-  Dim w As Direct3D.CustomVertex.PositionNormalTextured = New Direct3D.CustomVertex.PositionNormalTextured()
 
 End Sub
 
