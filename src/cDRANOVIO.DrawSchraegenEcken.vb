@@ -56,8 +56,8 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 12, 255)
-        ' CByte throws an OverflowException for T outside 0 to 255.
-        SetzeTextur(CByte(T))
+        ' T narrows to Byte, so T outside 0 to 255 throws an OverflowException.
+        SetzeTextur(T)
         ' The last argument is a third of the vertex count in every method here: 12 vertices give
         ' 4, and 6 give 2.
         RenderPolygon(255, 0, 4)
@@ -92,7 +92,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -124,7 +124,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -155,7 +155,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -183,7 +183,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -205,7 +205,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 12, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 4)
         FreigabeVertexBuffer(255)
     End Sub
@@ -226,7 +226,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 12, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 12, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 4)
         FreigabeVertexBuffer(255)
     End Sub
@@ -254,7 +254,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -278,7 +278,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class cDRANOVIO
         DreheVertexBuffer(ROTATEMODE.X, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), XR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Y, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), YR, 6, 255)
         DreheVertexBuffer(ROTATEMODE.Z, New Vector3(X + 0.5, Y + 0.5, Z + 0.5), ZR, 6, 255)
-        SetzeTextur(CByte(T))
+        SetzeTextur(T)
         RenderPolygon(255, 0, 2)
         FreigabeVertexBuffer(255)
     End Sub
