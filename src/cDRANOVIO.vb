@@ -512,7 +512,7 @@ Partial Public Class cDRANOVIO
     Public Sub SchaueCam(ByVal SpeedM As Single, ByVal SpeedR As Short)
 
         ' Man schaut nach links oder rechts 
-        If Taste(100) Or Taste(37) Then
+        If Taste(Keys.NumPad4) Or Taste(Keys.Left) Then
             Gierung += SpeedR
             ' Yaw wraps within one turn. With SpeedR 5, turning left from 355 gives 360, which is
             ' above 355, so Gierung becomes 5. Turning right from 5 gives 0, which is below 5, so
@@ -520,41 +520,38 @@ Partial Public Class cDRANOVIO
             If Gierung > 360 - SpeedR Then Gierung = SpeedR
         End If
         '
-        If Taste(102) Or Taste(39) Then
+        If Taste(Keys.NumPad6) Or Taste(Keys.Right) Then
             Gierung -= SpeedR
             If Gierung < SpeedR Then Gierung = 360
         End If
         '
         ' Man schaut nach oben oder unten 
-        If Taste(103) Or Taste(33) Then
+        If Taste(Keys.NumPad7) Or Taste(Keys.PageUp) Then
             ' Pitch stays between 0 and 180 only while Neigung is a multiple of SpeedR, because the
             ' check is made before the step.
             If Neigung > 0 Then Neigung -= SpeedR
         End If
         '
-        If Taste(97) Or Taste(34) Then
+        If Taste(Keys.NumPad1) Or Taste(Keys.PageDown) Then
             If Neigung < 180 Then Neigung += SpeedR
         End If
 
-        ' Key 101 (numpad 5) or 67 (C) sets the pitch back to 90, the middle of the 0 to 180
-        ' range.
-        If Taste(101) Or Taste(67) Then Neigung = 90
+        ' NumPad5 or C sets the pitch back to 90, the middle of the 0 to 180 range.
+        If Taste(Keys.NumPad5) Or Taste(Keys.C) Then Neigung = 90
 
         SetzeViewCam(Gierung, Neigung)
 
         ' 
         ' Man bewegt sich nach oben oder unten 
         '
-        If Taste(105) Or Taste(65) Then SpielerHoch(SpeedM)
-        ' The codes 105 and 65 are numpad 9 and A, 99 and 89 are numpad 3 and Y. Movement runs
-        ' after SetzeViewCam, so it uses the yaw already changed in this call.
-        If Taste(99) Or Taste(89) Then SpielerRunter(SpeedM)
+        If Taste(Keys.NumPad9) Or Taste(Keys.A) Then SpielerHoch(SpeedM)
+        ' Movement runs after SetzeViewCam, so it uses the yaw already changed in this call.
+        If Taste(Keys.NumPad3) Or Taste(Keys.Y) Then SpielerRunter(SpeedM)
         '
         ' Man geht nach vorne oder hinten 
         '
-        If Taste(104) Or Taste(38) Then SpielerVorwärts(Gierung, SpeedM)
-        ' The codes 104 and 38 are numpad 8 and Up, 98 and 40 are numpad 2 and Down.
-        If Taste(98) Or Taste(40) Then SpielerRückwärts(Gierung, SpeedM)
+        If Taste(Keys.NumPad8) Or Taste(Keys.Up) Then SpielerVorwärts(Gierung, SpeedM)
+        If Taste(Keys.NumPad2) Or Taste(Keys.Down) Then SpielerRückwärts(Gierung, SpeedM)
 
     End Sub
 
