@@ -370,9 +370,9 @@ Partial Public Class cDRANOVIO
         Dim I As Short
         Dim XBack As Integer
         If Center = True Then
-            ' Uses the fixed 16-pixel advance. Example: screen width 640 and a 5-character text
-            ' give 320 - 40 = 280.
-            XBack = mSchirmBreite / 2 - (iStringlength * 16) / 2
+            ' Each character advances FontBreite, 16 pixels. Example: screen width 640 and a
+            ' 5-character text give 320 - 40 = 280.
+            XBack = mSchirmBreite / 2 - (iStringlength * FontBreite) / 2
         Else
             XBack = X
         End If
@@ -380,7 +380,7 @@ Partial Public Class cDRANOVIO
         For I = 1 To iStringlength
             MidS = Mid(Text, I, 1)
             ZeichenAusgabe(X, Y, MidS)
-            X = X + 16
+            X = X + FontBreite
         Next
     End Sub
 
